@@ -1,5 +1,5 @@
 <%@ Page Language="vb" AutoEventWireup="false" EnableSessionState="True"
-    CodeFile="ArrivalMark.aspx.vb" Inherits="Radiology_ArrivalMark" %>
+    CodeBehind="ArrivalMark.aspx.vb" Inherits="Radiology_ArrivalMark" %>
 
 <%@ Register Src="./../UserControl/Navigation.ascx" TagName="Navigation" TagPrefix="UcNaviagation" %>
 <%@ Register Src="./../UserControl/footer.ascx" TagName="footer" TagPrefix="UcFooter" %>
@@ -19,6 +19,7 @@
     <!-- Fav and touch icons -->
     <link rel="shortcut icon" href="../img/favicon.ico" />
     <link rel="stylesheet" href="../jqueryui/css/cupertino/jquery-ui-1.10.0.custom.css" />
+    <script src="../Scripts/ArrivalMark.js" type="text/javascript"></script>
 </head>
 <body>
     <form id="form1" runat="server">
