@@ -37,5 +37,5 @@ CONF
 PATH="$root/stubs:$PATH" nohup fastcgi-mono-server4 /applications=/:$root/src /socket=tcp:127.0.0.1:$fcgi \
   >/tmp/arrivalmark-fastcgi.log 2>&1 &
 nginx -c $conf
-for i in $(seq 60); do curl -s -o /dev/null "http://127.0.0.1:$port/" && break; sleep 1; done
+for i in $(seq 60); do curl -sf -o /dev/null "http://127.0.0.1:$port/Scripts/ArrivalMark.js" && break; sleep 1; done
 echo "Arrival Mark: http://127.0.0.1:$port/Physiotherapy/ArrivalMark.aspx?Equipment=<code>&AppSerial=<no>&Time=<HH:MM:SS>"
