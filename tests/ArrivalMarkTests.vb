@@ -22,10 +22,11 @@ Public Class ArrivalMarkTests
             ((@k || '1')::bigint, 'Maria ' || @k, 'PT' || @k, 'D' || @k, 'P' || @k), ((@k || '2')::bigint, 'John ' || @k, '', 'D' || @k, 'P' || @k)")
   End Sub
 
-  Private Function Exec(ByVal Sql As String) As DataTable
+  Private Function Exec(ByVal Sql As String, Optional ByVal AppSerial As Long = 0) As DataTable
     Dim dt As New DataTable
     Using con As New NpgsqlConnection(ConnectionString), cmd As New NpgsqlCommand(Sql, con)
       cmd.Parameters.AddWithValue("k", Key.ToString)
+      cmd.Parameters.AddWithValue("n", AppSerial)
       con.Open()
       dt.Load(cmd.ExecuteReader())
     End Using
@@ -56,7 +57,7 @@ Public Class ArrivalMarkTests
   End Function
 
   Private Function Arrival(ByVal AppSerial As Long) As DataRow
-    Return Exec($"SELECT ARRIVED, BMC_SLNO, BMC_CNT, EMERGENCY FROM APPOINTMENT WHERE BK_SLNO = {AppSerial}").Rows(0)
+    Return Exec("SELECT ARRIVED, BMC_SLNO, BMC_CNT, EMERGENCY FROM APPOINTMENT WHERE BK_SLNO = @n", AppSerial).Rows(0)
   End Function
 
   <Fact>
