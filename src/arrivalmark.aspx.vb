@@ -126,6 +126,7 @@ Public Class Radiology_ArrivalMark
 
     Catch ex As Exception
       _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl & "", ex, "", "")
+      _genFun.RunScript(Me, "ShowError('Error','Data Not Saved')", False)
     End Try
 
   End Sub
