@@ -106,7 +106,6 @@ Public Class Radiology_ArrivalMark
         Next
 
         _PHDTO.DoCode = hiddocode.Value
-        Dim ProcCode As String = ""
         If chkemergency.Checked = True Then
           _PHDTO.Emergecy = "Y"c
         Else
