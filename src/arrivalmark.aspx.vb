@@ -23,7 +23,7 @@ Public Class Radiology_ArrivalMark
 
         _PHDTO = _PHBLL.GetAppoinmentDTO(Request("AppSerial"))
 
-        hidappno.Value = Request("AppSerial").Trim.ToString
+        hidappno.Value = Request("AppSerial").Trim
         txtName.Text = _PHDTO.PatientName
 
         hidPtno.Value = _PHDTO.PatientNo
